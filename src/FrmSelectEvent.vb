@@ -218,7 +218,14 @@ Public Class FrmSelectEvent
 			End If
 
 			'Get Maximum Points
-			giPointsMax = 40000
+			sCoef = GetParameter("COEF_PM", False)
+			' COEF_PM is in points and giPointsMax in hundredths, so 400 gives 40000, the value used
+			' when COEF_PM is not a number.
+			If IsNumeric(sCoef) Then
+				giPointsMax = CInt(sCoef) * 100
+			Else
+				giPointsMax = 40000
+			End If
 
 			'Get version (format) of input file
 			sCoef = GetParameter("COMPETITORS_FORMAT_VERSION", False)

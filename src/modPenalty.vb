@@ -1043,7 +1043,7 @@ Module modPenalty
                     .Append(SqlText(vsSex))
                     .Append("' ")
                     .Append("   AND    rsSeedPoints < 99000    AND rsRegno <> '' ")
-                    .Append("   AND    rsRun1RankCategory < 11 AND rsRun1Status = 0 ")
+                    .Append("   AND    rsRun1Posn4Penalty < 11 AND rsRun1Status = 0 ")
                     .Append("   ORDER BY rsSeedPoints LIMIT 5)")
                 Case 2
                     .Append("UPDATE Results SET rsBest5 = rsSeedPoints WHERE rsRun2Posn4Penalty < 11 ")

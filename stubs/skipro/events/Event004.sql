@@ -1,0 +1,16 @@
+-- A 1-run ski cross of ladies in the older SkiPro format with fewer than five coded finishers; no
+-- COEF_F, and DefaultCoefficients.ini holds SC_F only in [FIS-AL].
+CREATE TABLE TPARAMETERS (C_PARAM TEXT, C_VALUE TEXT);
+INSERT INTO TPARAMETERS VALUES ('CODEX','GBR4400'), ('DATE','46030'), ('TITLE1','Open Ski Cross'),
+ ('TITLE2','Ladies'), ('HEAT_NUMBER','1'), ('SPEED_ACCURACY','1'), ('DISCIPLINE','4'),
+ ('COMPETITORS_FORMAT_VERSION','2.05'), ('HEADER_FIS_DT','Grant'), ('HEADER_FIS_COURSE','Green Run'),
+ ('LOCATION','Milton Keynes'), ('ORGANISATION','Open Club');
+CREATE TABLE TEDITINGPARAMETERS (C_PARAM TEXT, C_VALUE TEXT);
+INSERT INTO TEDITINGPARAMETERS VALUES ('FONT_ZONE','Arial;11'), ('FONT_TITLE1','Arial;16'),
+ ('FONT_TITLE2','Arial;13');
+CREATE TABLE TCOMPETITORS (C_NUM INTEGER, C_CODE TEXT, C_LAST_NAME TEXT, C_FIRST_NAME TEXT,
+ C_SEX INTEGER, C_YEAR INTEGER, C_CATEGORY TEXT, C_CLUB TEXT, C_I25 INTEGER);
+INSERT INTO TCOMPETITORS VALUES
+ (71,'F071','Amos','Ada',2,1999,'SEN','Alpha',3000), (72,'F072','Best','Bo',2,2000,'SEN','Bravo',NULL),
+ (73,'F073','Carr','Cy',2,2001,'SEN','Delta',5000), (74,'F074','Drew','Di',2,2002,'SEN','Alpha',4000),
+ (75,'','Emms','Em',2,2003,'SEN','Bravo',NULL), (76,'','Fyfe','Fi',2,2004,'SEN','Delta',NULL);
