@@ -107,9 +107,9 @@ Module modPenalty
 
         sLeadingZeros = New String("0", 3 - Len(vsNum))
         If (bExFile = True) Then
-            sFileName = My.Settings.EVENTSFOLDER & "\Event" & sLeadingZeros & vsNum & "Ex.scdb"
+            sFileName = My.Settings.EVENTSFOLDER & IO.Path.DirectorySeparatorChar & "Event" & sLeadingZeros & vsNum & "Ex.scdb"
         Else
-            sFileName = My.Settings.EVENTSFOLDER & "\Event" & sLeadingZeros & vsNum & ".scdb"
+            sFileName = My.Settings.EVENTSFOLDER & IO.Path.DirectorySeparatorChar & "Event" & sLeadingZeros & vsNum & ".scdb"
         End If
 
         Return sFileName

@@ -41,11 +41,9 @@ Friend Class DialogAnswerer
         oLastAnswered = oDialog
         Dim oText = oDialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Seen.Add(oDialog.Text & ": " & If(oText Is Nothing, "", CStr(oText.GetValue(oDialog))))
-        If oAnswers.Count > 0 Then
-            oAnswers.Dequeue()(oDialog)
-        Else
-            oDialog.Close()
-        End If
+        ' The answer runs after this tick, so the timer can answer a dialog that the answer opens.
+        Dim oAnswer = If(oAnswers.Count > 0, oAnswers.Dequeue(), Sub(f As Form) f.Close())
+        oDialog.BeginInvoke(oAnswer, oDialog)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
