@@ -52,6 +52,9 @@ Public Class PreviewTests
                      {"(B)", "(A)", "(C)", "Applied penalty"}.Select(Function(l) Figure(oDisplay.webBrowser1, l)))
         ' U16 results rank only the U16 racers: Allen (51) first, Bell (52) second.
         Assert.Equal("1|2", Row("51", "rsRankCategory") & "|" & Row("52", "rsRankCategory"))
+        For Each sList In {"Did Not Finish - Run 2 (1)", "Disqualified - Run 2 (1)", "Dean Dan", "Keys Kit"}
+            Assert.Contains(sList, oDisplay.WebBrowser3.DocumentText)
+        Next
         oMain.Close()
     End Sub
 
@@ -97,7 +100,7 @@ Public Class PreviewTests
     End Sub
 
     <Fact>
-    Public Sub RacePointsFollowTheLeadersTimeAndTiesSharePlaces()
+    Public Sub RacePointsTiesAndNonFinishersOfOneRun()
         Dim oMain = OpenMain(NewEventsFolder())
         SelectEvent(oMain, "001")
         Dim oDisplay = Preview(oMain)
@@ -106,6 +109,11 @@ Public Class PreviewTests
         ' The uncoded racer (7) is ranked among all racers, not on the penalty sheet.
         Assert.Equal("5", Row("7", "rsPosition"))
         Assert.DoesNotContain("Green Gina", oDisplay.webBrowser1.DocumentText)
+        ' B takes the non-finisher's 15.00 in and the non-starter's 29.00 out.
+        Assert.Equal("131.00", Figure(oDisplay.webBrowser1, "(B)"))
+        For Each sList In {"Did Not Start - Run 1 (1)", "Did Not Finish - Run 1 (1)", "Disqualified - Run 1 (1)", "Jones Jane", "Ellis Eve", "King Kate"}
+            Assert.Contains(sList, oDisplay.WebBrowser3.DocumentText)
+        Next
         oMain.Close()
     End Sub
 
@@ -132,27 +140,6 @@ Public Class PreviewTests
         Assert.Equal({"670.00", "670.00", "365.00", "97.50", "120.00"},
                      {"(B)", "(A)", "(C)", "Calculated penalty", "Applied penalty"}.Select(Function(l) Figure(oDisplay.webBrowser1, l)))
         Assert.Equal("120", oMain.TxtMinPenalty.Text)
-        Assert.False(oMain.OptLadies.Checked)
-
-        ' Ladies: B takes the non-starter's 29.00 out, the DNF's 15.00 in.
-        oMain.OptLadies.Checked = True
-        Assert.Equal("131.00", Figure(Preview(oMain).webBrowser1, "(B)"))
-        oMain.Close()
-    End Sub
-
-    <Fact>
-    Public Sub ResultListsNameNonStartersNonFinishersAndDisqualified()
-        Dim oMain = OpenMain(NewEventsFolder())
-        SelectEvent(oMain, "001")
-        Dim sResults = Preview(oMain).WebBrowser3.DocumentText
-        For Each sList In {"Did Not Start - Run 1 (1)", "Did Not Finish - Run 1 (1)", "Disqualified - Run 1 (1)", "Jones Jane", "Ellis Eve", "King Kate"}
-            Assert.Contains(sList, sResults)
-        Next
-        SelectEvent(oMain, "003")
-        Dim sCombined = Preview(oMain).WebBrowser3.DocumentText
-        For Each sList In {"Did Not Finish - Run 2 (1)", "Disqualified - Run 2 (1)", "Dean Dan", "Keys Kit"}
-            Assert.Contains(sList, sCombined)
-        Next
         oMain.Close()
     End Sub
 End Class
