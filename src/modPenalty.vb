@@ -833,6 +833,8 @@ Module modPenalty
         ' is only ever cleared here, so the caller must set it True beforehand.
         If (giNumOfResults < 5) Then
             rbValidPenalty = False
+            gdCalculatedPenalty = 0
+            gdAppliedPenalty = 0
         Else
             prgBar.PerformStep()
             ' CheckMaxPoints overwrites giNumOfResults with the count of top-10 racers whose seed

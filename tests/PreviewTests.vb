@@ -61,9 +61,14 @@ Public Class PreviewTests
     <Fact>
     Public Sub FewerThanFiveCodedFinishersGiveNoPenalty()
         Dim oMain = OpenMain(NewEventsFolder())
+        ' Event 003 is worked out first: its penalty must not stand in 004's result lists.
+        SelectEvent(oMain, "003")
+        Preview(oMain)
         SelectEvent(oMain, "004")
         Dim oDisplay = Preview(oMain)
         Assert.Contains("Not enough seeded racers to calculate a Penalty", oDisplay.webBrowser1.DocumentText)
+        Assert.Contains("APPLIED PENALTY: 0.00", oDisplay.WebBrowser2.DocumentText)
+        Assert.Contains("CALCULATED PENALTY: 0.00", oDisplay.WebBrowser2.DocumentText)
         oMain.Close()
     End Sub
 
