@@ -323,6 +323,7 @@ Public Class clsResults
         msFirstName = ""
         msSex = ""
         msYear = ""
+        msCategory = ""
         msClub = ""
         ' Statuses default to 9 and points to 99999. GetCompetitors reads a status of 9 as "no
         ' status filter", so rows whose status really is 9 cannot be picked out by status.
@@ -445,9 +446,8 @@ Public Class clsResults
 
     End Function
     ''' <summary>
-    ''' Adds one row from the current fields and returns the count from ExecuteNonQuery. rowsUpdated
-    ''' is not reset, so after a failure the returned value is the one left by the last call on this
-    ''' object, or 0 on a new object.
+    ''' Adds one row from the current fields and returns the count from ExecuteNonQuery, or 0 after a
+    ''' failure.
     ''' </summary>
     Public Function Insert() As Integer
 
@@ -527,6 +527,7 @@ Public Class clsResults
 
         Catch ex As Exception
             DisplayError(MODULE_NAME, "Insert", ex, sbSQL.ToString)
+            rowsUpdated = 0
         Finally
             Insert = rowsUpdated
         End Try
@@ -534,8 +535,7 @@ Public Class clsResults
     End Function
     ''' <summary>
     ''' Rewrites every column except rsBib on every row whose rsBib equals Bib. If no row matches,
-    ''' nothing changes. rowsUpdated is not reset, so after a failure the value returned is the one
-    ''' left by the last call on this object.
+    ''' nothing changes. After a failure it returns 0.
     ''' </summary>
     Public Function Modify() As Integer
 
@@ -581,6 +581,7 @@ Public Class clsResults
 
         Catch ex As Exception
             DisplayError(MODULE_NAME, "Modify", ex, sbSQL.ToString)
+            rowsUpdated = 0
         Finally
             Modify = rowsUpdated
         End Try
@@ -607,6 +608,7 @@ Public Class clsResults
 
         Catch ex As Exception
             DisplayError(MODULE_NAME, "Delete", ex, sSQL)
+            rowsUpdated = 0
         Finally
             Delete = rowsUpdated
         End Try

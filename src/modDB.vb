@@ -127,12 +127,16 @@ Module modDB
 			SQLcommand.CommandText = sql
 			Return SQLcommand.ExecuteNonQuery
 		Else
-			SQLconnect.ConnectionString = connection
-			SQLconnect.Open()
-			SQLcommand = SQLconnect.CreateCommand
-			SQLcommand.CommandText = sql
-			ExecuteNonQuery = SQLcommand.ExecuteNonQuery
-			DisposeConnection()
+			' Finally closes the connection on an error too, so the next call can open it again.
+			Try
+				SQLconnect.ConnectionString = connection
+				SQLconnect.Open()
+				SQLcommand = SQLconnect.CreateCommand
+				SQLcommand.CommandText = sql
+				ExecuteNonQuery = SQLcommand.ExecuteNonQuery
+			Finally
+				DisposeConnection()
+			End Try
 		End If
 	End Function
 
@@ -141,11 +145,15 @@ Module modDB
 	''' </summary>
 	''' <remarks></remarks>
 	Public Sub EndTransaction()
-		' Requires the command left open by BeginTransaction.
-		SQLcommand.CommandText = "COMMIT"
-		SQLcommand.ExecuteNonQuery()
-		DisposeConnection()
-		gbInTransaction = False
+		' Requires the command left open by BeginTransaction. A failed COMMIT still closes the
+		' connection, which rolls the transaction back.
+		Try
+			SQLcommand.CommandText = "COMMIT"
+			SQLcommand.ExecuteNonQuery()
+		Finally
+			DisposeConnection()
+			gbInTransaction = False
+		End Try
 	End Sub
 
 	''' <summary>
