@@ -81,46 +81,51 @@ Public Class FrmSelectEvent
 			For i = 0 To sEventFileNames.GetUpperBound(0)
 				' Now look for a valid event file xxxxxxxxEvent###.scdb
 				If sEventFileNames(i) Like "*Event###.scdb" Then
-					sConnection = GetConnection(sEventFileNames(i))
+					Try
+						sConnection = GetConnection(sEventFileNames(i))
 
-					dt = modDB.GetDataTable(sConnection, sSql)
+						dt = modDB.GetDataTable(sConnection, sSql)
 
-					' add Event Number
-					lstItem = New ListViewItem
-					lstItem.Text = GetFileNumber(sEventFileNames(i))
-					' add Event Name
-					subItem = New ListViewItem.ListViewSubItem
-					subItem.Name = "Event"
-					' Row 2 is TITLE1.
-					subItem.Text = CStr(dt.Rows(2).Item(0))
-					lstItem.SubItems.Add(subItem)
-					' add Desc
-					subItem = New ListViewItem.ListViewSubItem
-					subItem.Name = "Desc"
-					' Row 3 is TITLE2.
-					subItem.Text = CStr(dt.Rows(3).Item(0))
-					lstItem.SubItems.Add(subItem)
-					' add Date
-					subItem = New ListViewItem.ListViewSubItem
-					subItem.Name = "Date"
-					' Row 1 is DATE, held as an OLE Automation date number. A non-numeric value
-					' leaves the column blank.
-					sDate = CStr(dt.Rows(1).Item(0))
-					If IsNumeric(sDate) Then
-						subItem.Text = FormatDateTime(DateTime.FromOADate(CDbl(sDate)), DateFormat.ShortDate)
-					Else
-						subItem.Text = ""
-					End If
-					lstItem.SubItems.Add(subItem)
-					' add Codex
-					subItem = New ListViewItem.ListViewSubItem
-					subItem.Name = "Codex"
-					' Row 0 is CODEX.
-					subItem.Text = CStr(dt.Rows(0).Item(0))
-					lstItem.SubItems.Add(subItem)
+						' add Event Number
+						lstItem = New ListViewItem
+						lstItem.Text = GetFileNumber(sEventFileNames(i))
+						' add Event Name
+						subItem = New ListViewItem.ListViewSubItem
+						subItem.Name = "Event"
+						' Row 2 is TITLE1.
+						subItem.Text = CStr(dt.Rows(2).Item(0))
+						lstItem.SubItems.Add(subItem)
+						' add Desc
+						subItem = New ListViewItem.ListViewSubItem
+						subItem.Name = "Desc"
+						' Row 3 is TITLE2.
+						subItem.Text = CStr(dt.Rows(3).Item(0))
+						lstItem.SubItems.Add(subItem)
+						' add Date
+						subItem = New ListViewItem.ListViewSubItem
+						subItem.Name = "Date"
+						' Row 1 is DATE, held as an OLE Automation date number. A non-numeric value
+						' leaves the column blank.
+						sDate = CStr(dt.Rows(1).Item(0))
+						If IsNumeric(sDate) Then
+							subItem.Text = FormatDateTime(DateTime.FromOADate(CDbl(sDate)), DateFormat.ShortDate)
+						Else
+							subItem.Text = ""
+						End If
+						lstItem.SubItems.Add(subItem)
+						' add Codex
+						subItem = New ListViewItem.ListViewSubItem
+						subItem.Name = "Codex"
+						' Row 0 is CODEX.
+						subItem.Text = CStr(dt.Rows(0).Item(0))
+						lstItem.SubItems.Add(subItem)
 
-					' add item to listview
-					lsvRaces.Items.Add(lstItem)
+						' add item to listview
+						lsvRaces.Items.Add(lstItem)
+					Catch ex As Exception
+						' A file that cannot be read is reported and left out, and the listing goes on.
+						DisplayError(MODULE_NAME, "FrmSelectEvent_Load", ex, sEventFileNames(i))
+					End Try
 				End If
 			Next i
 
@@ -131,7 +136,7 @@ Public Class FrmSelectEvent
 			Next
 
 		Catch ex As Exception
-			' An error in any file ends the listing, and events already added stay in the list.
+			' An error outside the files ends the listing, and events already added stay in the list.
 			DisplayError(MODULE_NAME, "FrmSelectEvent_Load", ex, "")
 		End Try
 
@@ -169,8 +174,9 @@ Public Class FrmSelectEvent
 			gsDate = ReverseDate(item.SubItems("Date").Text)
 
 			' Get and validate number of runs as 1 or 2 - used for calculations of time differences
-			giNumOfRuns = CInt(GetParameter("HEAT_NUMBER", False))
-			If IsNumeric(giNumOfRuns) Then
+			sCoef = GetParameter("HEAT_NUMBER", False)
+			If IsNumeric(sCoef) Then
+				giNumOfRuns = CInt(sCoef)
 				' Only 1 or 2 runs are accepted, and anything else aborts the selection.
 				If (giNumOfRuns = 1 Or giNumOfRuns = 2) Then
 

@@ -34,45 +34,50 @@ Public Class frmSelectEvent
                 ' Each # matches one digit, so only names like "Event012.scdb" with exactly three
                 ' digits are listed.
                 If sEventTables(i) Like "*Event###.scdb" Then
-                    sConnection = GetConnection(sEventTables(i))
-                    dtEventDates = GetDataTable(sConnection, sEventDB)
+                    Try
+                        sConnection = GetConnection(sEventTables(i))
+                        dtEventDates = GetDataTable(sConnection, sEventDB)
 
-                    lItm = New ListViewItem
-                    lItm.Text = GetFileNumber(sEventTables(i))
+                        lItm = New ListViewItem
+                        lItm.Text = GetFileNumber(sEventTables(i))
 
-                    lItmSub = New ListViewItem.ListViewSubItem
-                    lItmSub.Name = "Event"
-                    ' The query sorts by C_PARAM, so rows come back as CODEX, DATE, TITLE1, TITLE2
-                    ' (rows 0 to 3). If a parameter is missing, the later rows shift, and with
-                    ' fewer than four rows this throws. The Catch then stops loading the remaining
-                    ' files.
-                    lItmSub.Text = CStr(dtEventDates.Rows(2).Item(0))
-                    lItm.SubItems.Add(lItmSub)
+                        lItmSub = New ListViewItem.ListViewSubItem
+                        lItmSub.Name = "Event"
+                        ' The query sorts by C_PARAM, so rows come back as CODEX, DATE, TITLE1, TITLE2
+                        ' (rows 0 to 3). If a parameter is missing, the later rows shift, and with
+                        ' fewer than four rows this throws. The Catch below reports the file and the
+                        ' remaining files are still loaded.
+                        lItmSub.Text = CStr(dtEventDates.Rows(2).Item(0))
+                        lItm.SubItems.Add(lItmSub)
 
-                    lItmSub = New ListViewItem.ListViewSubItem
-                    lItmSub.Name = "Desc"
-                    lItmSub.Text = CStr(dtEventDates.Rows(3).Item(0))
-                    lItm.SubItems.Add(lItmSub)
+                        lItmSub = New ListViewItem.ListViewSubItem
+                        lItmSub.Name = "Desc"
+                        lItmSub.Text = CStr(dtEventDates.Rows(3).Item(0))
+                        lItm.SubItems.Add(lItmSub)
 
-                    lItmSub = New ListViewItem.ListViewSubItem
-                    lItmSub.Name = "Date"
-                    sTmp = CStr(dtEventDates.Rows(1).Item(0))
-                    If IsNumeric(sTmp) Then
-                        ' The date is stored as an OLE Automation day count, so 2 becomes 1
-                        ' January 1900. A non-numeric value leaves the cell blank.
-                        lItmSub.Text = FormatDateTime(Date.FromOADate(CDbl(sTmp)), DateFormat.ShortDate)
-                    Else
-                        lItmSub.Text = ""
-                    End If
+                        lItmSub = New ListViewItem.ListViewSubItem
+                        lItmSub.Name = "Date"
+                        sTmp = CStr(dtEventDates.Rows(1).Item(0))
+                        If IsNumeric(sTmp) Then
+                            ' The date is stored as an OLE Automation day count, so 2 becomes 1
+                            ' January 1900. A non-numeric value leaves the cell blank.
+                            lItmSub.Text = FormatDateTime(Date.FromOADate(CDbl(sTmp)), DateFormat.ShortDate)
+                        Else
+                            lItmSub.Text = ""
+                        End If
 
-                    lItm.SubItems.Add(lItmSub)
+                        lItm.SubItems.Add(lItmSub)
 
-                    lItmSub = New ListViewItem.ListViewSubItem
-                    lItmSub.Name = "Codex"
-                    lItmSub.Text = CStr(dtEventDates.Rows(0).Item(0))
-                    lItm.SubItems.Add(lItmSub)
+                        lItmSub = New ListViewItem.ListViewSubItem
+                        lItmSub.Name = "Codex"
+                        lItmSub.Text = CStr(dtEventDates.Rows(0).Item(0))
+                        lItm.SubItems.Add(lItmSub)
 
-                    lsvRaces.Items.Add(lItm)
+                        lsvRaces.Items.Add(lItm)
+                    Catch ex As Exception
+                        ' A file that cannot be read is reported and left out, and the listing goes on.
+                        DisplayError(MODULE_NAME, "frmSelectEvent_Load", ex, sEventTables(i))
+                    End Try
                 End If
             Next i
             ' Only columns 1 to 4 are auto-sized. Column 0 keeps its fixed width of 35.
@@ -106,8 +111,9 @@ Public Class frmSelectEvent
             gsDesc = item.SubItems.Item("Desc").Text
             gsDate = ReverseDate(item.SubItems.Item("Date").Text)
 
-            giNumOfRuns = CInt(GetParameter("HEAT_NUMBER", False))
-            If IsNumeric(giNumOfRuns) Then
+            sTmp = GetParameter("HEAT_NUMBER", False)
+            If IsNumeric(sTmp) Then
+                giNumOfRuns = CInt(sTmp)
                 ' Only 1 or 2 runs are accepted. Anything else aborts and closes the dialog.
                 If (giNumOfRuns = 1) Or (giNumOfRuns = 2) Then
                     ' good

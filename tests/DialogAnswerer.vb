@@ -9,6 +9,7 @@ Friend Class DialogAnswerer
     Private ReadOnly oTimer As New Timer With {.Interval = 100}
     Private ReadOnly oAnswers As Queue(Of Action(Of Form))
     Private oLastAnswered As Form
+    Private iTicksOpen As Integer
     ''' <summary>"Caption: message" of each dialog met, in order.</summary>
     Public ReadOnly Seen As New List(Of String)
 
@@ -37,8 +38,15 @@ Friend Class DialogAnswerer
     Private Sub Answer(sender As Object, e As EventArgs)
         ' The dialog on top is answered once; a dialog under it is answered again once that closes.
         Dim oDialog = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If oDialog Is Nothing OrElse oDialog Is oLastAnswered Then Exit Sub
+        If oDialog Is Nothing Then Exit Sub
+        If oDialog Is oLastAnswered Then
+            ' An answer whose handler failed leaves its dialog open: closed after 2 s, the test fails rather than waits.
+            iTicksOpen += 1
+            If iTicksOpen = 20 Then oDialog.Close()
+            Exit Sub
+        End If
         oLastAnswered = oDialog
+        iTicksOpen = 0
         Dim oText = oDialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Seen.Add(oDialog.Text & ": " & If(oText Is Nothing, "", CStr(oText.GetValue(oDialog))))
         ' The answer runs after this tick, so the timer can answer a dialog that the answer opens.

@@ -45,16 +45,22 @@ Public Class SelectEventTests
         End Using
         oMain.Close()
 
-        oMain = OpenMain(NewEventsFolder())
+        ' Event 006 is event 005 with no number of runs.
+        Dim sEvents = NewEventsFolder()
+        File.Copy(Path.Combine(sEvents, "Event005.scdb"), Path.Combine(sEvents, "Event006.scdb"))
+        ExecuteNonQuery(GetConnection(Path.Combine(sEvents, "Event006.scdb")), "UPDATE TPARAMETERS SET C_VALUE = '' WHERE C_PARAM = 'HEAT_NUMBER'")
+        oMain = OpenMain(sEvents)
         Using oAnswerer As New DialogAnswerer(DialogAnswerer.PickEvent(Nothing), Sub(oMessage) oMessage.Close(), DialogAnswerer.Press("Cancel"))
             oMain.BtnEvent.PerformClick()
             Assert.Equal({"Select an Event: ", "Import Event: Select an Event to Import or press Cancel", "Select an Event: "}, oAnswerer.Seen)
         End Using
         Assert.Equal("", oMain.txtEvent.Text)
 
-        Assert.Equal({"Select an Event: ", "Import Event: Event must contain 1 or 2 completed runs - unable to calculate penalty"},
-                     SelectEvent(oMain, "005"))
-        Assert.Equal("", oMain.txtEvent.Text)
+        For Each sNum In {"005", "006"}
+            Assert.Equal({"Select an Event: ", "Import Event: Event must contain 1 or 2 completed runs - unable to calculate penalty"},
+                         SelectEvent(oMain, sNum))
+            Assert.Equal("", oMain.txtEvent.Text)
+        Next
         oMain.Close()
     End Sub
 
