@@ -150,6 +150,13 @@ Public Class FrmMain
         Else
             sCodexSex = IIf(giCodexSex = 1, "M", "F")
         End If
+        ' A blank box is read as its default below; any other text must be a number.
+        For Each oBox As TextBox In {TxtMinPenalty, TxtCategoryAdder, TxtPointsMax}
+            If oBox.Text <> "" And Not IsNumeric(oBox.Text) Then
+                MsgBox("Please enter numbers for Min Penalty, Points Max and Category Adder", vbInformation, "Calculate Penalty")
+                Exit Sub
+            End If
+        Next
 
         UpdateSeedpoints()
         UpdateTimesAdditionOfRuns()

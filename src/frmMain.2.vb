@@ -146,6 +146,14 @@ Public Class frmMain
         Else
             sSex = IIf(giCodexSex = 1, "M", "F")
         End If
+        ' A blank box is read as its default below; any other text must be a number.
+        For Each oBox As TextBox In {txtMinPenalty, txtCategoryAdder, txtPointsMax}
+            If oBox.Text <> "" And Not IsNumeric(oBox.Text) Then
+                MsgBox("Please enter numbers for Min Penalty, Points Max and Category Adder",
+                       vbOKOnly + vbInformation, "Calculate Penalty")
+                Exit Sub
+            End If
+        Next
 
 
         ' Update the total time and number off runs before calculating the penalty

@@ -530,6 +530,8 @@ Module modPenalty
         Dim viPosition As Integer = 0
         Dim viBaseTime As Integer = 0
         Dim viPreviousTime As Integer = 0
+        ' The place shared by equal times; the leader's is 1.
+        Dim viPlace As Integer = 1
         Dim vdPointsCalc As Decimal = 0
 
         Try
@@ -588,11 +590,12 @@ Module modPenalty
                                 ' Equal times share a place, and the next different time skips
                                 ' ahead. Example: 60.00, 60.00 and 61.00 rank 1, 1 and 3.
                                 If (.Time = viPreviousTime) Then
-                                    .Posn4Penalty = viPosition
+                                    .Posn4Penalty = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Posn4Penalty = viPosition
                                 End If
 
@@ -600,11 +603,12 @@ Module modPenalty
                                 vdPointsCalc = ((.Run1Time / viBaseTime) - 1) * giFfactor
                                 .Run1Points = Convert.ToInt32(vdPointsCalc * 100)
                                 If (.Run1Time = viPreviousTime) Then
-                                    .Run1Posn4Penalty = viPosition
+                                    .Run1Posn4Penalty = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Run1Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Run1Posn4Penalty = viPosition
                                 End If
 
@@ -612,11 +616,12 @@ Module modPenalty
                                 vdPointsCalc = ((.Run2Time / viBaseTime) - 1) * giFfactor
                                 .Run2Points = Convert.ToInt32(vdPointsCalc * 100)
                                 If (.Run2Time = viPreviousTime) Then
-                                    .Run2Posn4Penalty = viPosition
+                                    .Run2Posn4Penalty = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Run2Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Run2Posn4Penalty = viPosition
                                 End If
                         End Select
@@ -645,6 +650,7 @@ Module modPenalty
         Dim viPosition As Integer = 0
         Dim viBaseTime As Integer = 0
         Dim viPreviousTime As Integer = 0
+        Dim viPlace As Integer = 1
 
         Try
             Select Case viRun
@@ -690,31 +696,34 @@ Module modPenalty
                                 ' through FormatTime.
                                 .Gap = .Time - viBaseTime
                                 If (.Time = viPreviousTime) Then
-                                    .Position = viPosition
+                                    .Position = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Position = viPosition
                                 End If
 
                             Case 1
                                 If (.Run1Time = viPreviousTime) Then
-                                    .Run1Position = viPosition
+                                    .Run1Position = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Run1Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Run1Position = viPosition
                                 End If
 
                             Case 2
                                 If (.Run2Time = viPreviousTime) Then
-                                    .Run2Position = viPosition
+                                    .Run2Position = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Run2Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Run2Position = viPosition
                                 End If
                         End Select
@@ -741,6 +750,7 @@ Module modPenalty
         Dim viPosition As Integer = 0
         Dim viBaseTime As Integer = 0
         Dim viPreviousTime As Integer = 0
+        Dim viPlace As Integer = 1
 
         Try
             Select Case viRun
@@ -781,31 +791,34 @@ Module modPenalty
 
                             Case 0
                                 If (.Time = viPreviousTime) Then
-                                    .RankCategory = viPosition
+                                    .RankCategory = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .RankCategory = viPosition
                                 End If
 
                             Case 1
                                 If (.Run1Time = viPreviousTime) Then
-                                    .Run1RankCategory = viPosition
+                                    .Run1RankCategory = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Run1Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Run1RankCategory = viPosition
                                 End If
 
                             Case 2
                                 If (.Run2Time = viPreviousTime) Then
-                                    .Run2RankCategory = viPosition
+                                    .Run2RankCategory = viPlace
                                     viPosition += 1
                                 Else
                                     viPreviousTime = .Run2Time
                                     viPosition += 1
+                                    viPlace = viPosition
                                     .Run2RankCategory = viPosition
                                 End If
                         End Select
@@ -2090,8 +2103,7 @@ Module modPenalty
             .Append("</div>")
             .Append("<div id=""blockright"">")
             Select Case True
-                ' With two runs and giCountU16 exactly 1, no case matches and no codex is printed.
-                Case (giCountU16 > 1 And giNumOfRuns = 2)
+                Case (giCountU16 > 0 And giNumOfRuns = 2)
                     .Append(HtmlText(GetCodex(gsCodex, viDisplayType)) & " / ")
                 Case (giCountU16 = 0 And giNumOfRuns = 2)
                     .Append(HtmlText(GetU14Codex(gsCodex, viDisplayType)) & " / ")

@@ -96,21 +96,30 @@ Public Class PreviewTests
             oMain.OptMen.Checked = False
             gbLoading = False
             oMain.BtnPreview.PerformClick()
+            oMain.OptLadies.Checked = True
+            oMain.TxtMinPenalty.Text = "abc"
+            oMain.BtnPreview.PerformClick()
             oSeen.AddRange(oAnswerer.Seen)
         End Using
         Assert.Equal({"Calculate Penalty: Please select an Event to calculate the penalty for",
                       "Calculate Penalty: Please select the age groups in your race before trying to calculate the penalty",
-                      "Calculate Penalty: Please select Ladies or Men before trying to calculate the penalty"}, oSeen)
+                      "Calculate Penalty: Please select Ladies or Men before trying to calculate the penalty",
+                      "Calculate Penalty: Please enter numbers for Min Penalty, Points Max and Category Adder"}, oSeen)
+        Assert.False(oMain.prgBar.Visible)
         oMain.Close()
     End Sub
 
     <Fact>
     Public Sub RacePointsTiesAndNonFinishersOfOneRun()
-        Dim oMain = OpenMain(NewEventsFolder())
+        Dim sEvents = NewEventsFolder()
+        ExecuteNonQuery(GetConnection(Path.Combine(sEvents, "Event001Ex.scdb")), "UPDATE TTIMEINFOS_HEAT1 SET C_TIME = 454500 WHERE C_NUM = 4")
+        Dim oMain = OpenMain(sEvents)
         SelectEvent(oMain, "001")
         Dim oDisplay = Preview(oMain)
-        ' F 730, leader 45.00: 45.45 is 1% behind, 7.30 points; 45.90 is 2% behind, 14.60 points.
-        Assert.Equal({"1|0", "2|730", "2|730", "4|1460"}, {"1", "2", "3", "4"}.Select(Function(b) Row(b, "rsPosn4Penalty || '|' || rsRacePoints")))
+        ' F 730, leader 45.00: three racers share 45.45, 1% behind, 7.30 points, and place 2; 46.80 is
+        ' 4% behind, 29.20 points, in place 5.
+        Assert.Equal({"1|0|1", "2|730|2", "2|730|2", "2|730|2", "5|2920|6"},
+                     {"1", "2", "3", "4", "6"}.Select(Function(b) Row(b, "rsPosn4Penalty || '|' || rsRacePoints || '|' || rsPosition")))
         ' The uncoded racer (7) is ranked among all racers, not on the penalty sheet.
         Assert.Equal("5", Row("7", "rsPosition"))
         Assert.DoesNotContain("Green Gina", oDisplay.webBrowser1.DocumentText)
