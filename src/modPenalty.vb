@@ -128,10 +128,9 @@ Module modPenalty
     ''' strings return "".
     ''' </summary>
     Public Function FormatPoints(vPoints) As String
-        Const vbIsNumberType As Boolean = True
         ' Select Case True takes the first case that is True. Nothing fails every TypeOf test and
         ' reaches IsNothing.
-        Select Case vbIsNumberType
+        Select Case True
             Case (TypeOf vPoints Is Integer Or TypeOf vPoints Is Long)
                 Return Format(vPoints / 100, "0.00")
             Case (TypeOf vPoints Is String)
@@ -336,7 +335,6 @@ Module modPenalty
     End Sub
     Public Sub SetupEventCompetitors(ByRef prgBar As ProgressBar)
         Dim sbSQL As New System.Text.StringBuilder
-        Dim dt_Temp As New DataTable
 
         Try
             OpenConnection(gsConnection)
@@ -420,7 +418,6 @@ Module modPenalty
 
     Public Sub UpdateSeedpoints()
         Dim sbSQL As New System.Text.StringBuilder
-        Dim dt_Temp As New DataTable
 
         Try
             'Get the right seed points column in the competitors file
@@ -1722,8 +1719,8 @@ Module modPenalty
         Dim vsLogoY2 As String
         Dim sbLogo As New System.Text.StringBuilder(5000)
 
-        Dim vi_X1 As Integer
-        Dim vi_X2 As Integer
+        Dim viWidth As Integer
+        Dim viHeight As Integer
         Dim viMaxHeight As Integer
 
         ' Logos are read from LOGO1 to LOGO8, and an empty file name skips that slot.
@@ -1738,11 +1735,10 @@ Module modPenalty
                 vsLogoY2 = GetParameter("LOGO" & vsLogo & "_Y2", True)
 
                 If CInt(vsLogoY1) < 400 Then                   ' Ignore logos at the bottom
-                    ' vi_X1 holds the width and vi_X2 the height. Example: X1 10 and X2 110 give
-                    ' 100px.
-                    vi_X1 = CInt(vsLogoX2) - CInt(vsLogoX1)
-                    vi_X2 = CInt(vsLogoY2) - CInt(vsLogoY1)
-                    If vi_X2 > viMaxHeight Then viMaxHeight = vi_X2
+                    ' Example: X1 10 and X2 110 give a width of 100px.
+                    viWidth = CInt(vsLogoX2) - CInt(vsLogoX1)
+                    viHeight = CInt(vsLogoY2) - CInt(vsLogoY1)
+                    If viHeight > viMaxHeight Then viMaxHeight = viHeight
 
                     With sbLogo
                         .Append("<img src=""")
@@ -1761,11 +1757,11 @@ Module modPenalty
                         .Append("px; ")
 
                         .Append("width:")
-                        .Append(vi_X1)
+                        .Append(viWidth)
                         .Append("px; ")
 
                         .Append("height:")
-                        .Append(vi_X2)
+                        .Append(viHeight)
                         .Append("px"">")
                         .Append(" ")
                     End With
@@ -1784,7 +1780,6 @@ Module modPenalty
 
     Private Function GetJury(viDisplayType As Integer) As String
         Dim vsName As String = ""
-        Dim vsIOF As String = ""
         Dim vsSpace As String = "&emsp;&emsp;&emsp;"
 
         Dim sbJury As New System.Text.StringBuilder(1000)
@@ -2300,7 +2295,7 @@ Module modPenalty
             ' Characters 4 to 7 are read as a number and raised by 1, 2 or 3 for display types 4,
             ' 5 and 6. Example: 1234 there becomes 1236 for type 5. Leading zeros are lost, so
             ' 0123 becomes 124 and the codex gets one character shorter.
-            Dim viSeq As Integer = Mid(vsCodex, 4, 4).ToString
+            Dim viSeq As Integer = Mid(vsCodex, 4, 4)
             Select Case viDisplayType
                 Case 4
                     viSeq += 1
@@ -2326,7 +2321,7 @@ Module modPenalty
         ' Only display type 5 changes the codex, by adding 1 to characters 4 to 7. Leading zeros
         ' are lost as in GetCodex.
         If (viDisplayType = 5) Then
-            Dim viSeq As Integer = Mid(vsCodex, 4, 4).ToString
+            Dim viSeq As Integer = Mid(vsCodex, 4, 4)
             viSeq += 1
             sCodex = Mid(vsCodex, 1, 3) & viSeq.ToString & Mid(vsCodex, 8)
         End If
