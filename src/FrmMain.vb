@@ -13,7 +13,7 @@ Public Class FrmMain
             ' gbLoading stays set until the Finally block, so option handlers do nothing during
             ' load even if an error occurs.
             gbLoading = True                        ' This will stop some of the events happening until the form is complete
-            Me.Text = "Penalty Calculator V2026.1"
+            Me.Text = "Penalty Calculator " & gsVersion
 
             Me.Size = My.Settings.FrmMainSize
 
@@ -125,7 +125,6 @@ Public Class FrmMain
         ' A new display window is made on each click, so several result windows can be open at
         ' once.
         Dim frmDisplay As New frmDisplay
-        Dim cErrors As New Collection
 
         '----------------------------------------------------------------------------------------
         ' Check incoming information
@@ -193,7 +192,7 @@ Public Class FrmMain
                     DisplayNoPenalty(frmDisplay.webBrowser1, prgBar)
                 End If
 
-                'Results for Penalty calculationManually adjust results
+                'Results for Penalty calculation
                 frmDisplay.TabPage2.Text = "Results for Penalty Calc"
                 DisplayResults(frmDisplay.WebBrowser2, sCodexSex, 2, "Results for Penalty Calculation ", prgBar)
                 'Results for All runs
@@ -280,7 +279,7 @@ Public Class FrmMain
                     DisplayNoPenalty(frmDisplay.webBrowser1, prgBar)
                 End If
 
-                'Results for Penalty calculationManually adjust results
+                'Results for Penalty calculation
                 frmDisplay.TabPage2.Text = "Results for Penalty Calc"
                 DisplayResults(frmDisplay.WebBrowser2, sCodexSex, 2, "Results for Penalty Calculation ", prgBar)
                 'Results for All runs

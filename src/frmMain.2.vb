@@ -123,7 +123,6 @@ Public Class frmMain
         ' Show the penalty schedules
         Dim bPenalty As Boolean = True
         Dim oFrmDisplay As New frmDisplay
-        Dim kRace As New Collection
         If txtEvent.Text = "" Then
             MsgBox("Please select an Event to calculate the penalty for",
                    vbOKOnly + vbInformation, "Calculate Penalty")

@@ -8,7 +8,6 @@ Public Class frmSelectEvent
     Private Sub frmSelectEvent_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim sEventTables() As String
         Dim sEventDB As String = ""
-        Dim sCodex As String = ""
         Dim lItm As ListViewItem
         Dim lItmSub As ListViewItem.ListViewSubItem
         Dim sTmp As String = ""
