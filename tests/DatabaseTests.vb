@@ -1,5 +1,5 @@
 ''' <summary>
-''' The database helpers that every job runs through: a failed statement or COMMIT leaves the shared
+''' The database helpers that every calculation runs through: a failed statement or COMMIT leaves the shared
 ''' connection closed for the next call, and Refresh keeps nothing of the last row.
 ''' </summary>
 Public Class DatabaseTests

@@ -1,4 +1,4 @@
-''' <summary>J1 to J3: the main window starts and closes, and its two folder buttons.</summary>
+''' <summary>The main window starts and closes, and its two folder buttons.</summary>
 Public Class MainWindowTests
 
     Private Shared Function PenaltyDatabase(vsEventsFolder As String) As String

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J5: Preview works out the penalty and shows the results window. The figures expected are worked
+''' Preview works out the penalty and shows the results window. The figures expected are worked
 ''' out by hand from the stand-in events in stubs/skipro/events.
 ''' </summary>
 Public Class PreviewTests

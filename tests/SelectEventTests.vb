@@ -1,4 +1,4 @@
-''' <summary>J4: the third Select lists the events and imports the one chosen.</summary>
+''' <summary>The third Select lists the events and imports the one chosen.</summary>
 Public Class SelectEventTests
 
     <Fact>
